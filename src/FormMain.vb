@@ -137,7 +137,7 @@ Public Class FormMain
             Me.Icon = My.Resources.pws_icon
 
             Dim sn As String = .Element("SerialNumber").Value, misc As String = .Element("Miscellaneous").Value
-            If sn.Length = 35 Then
+            If sn.Length = 34 Then ' the length of a registration code
                 Registered = CheckData4Purch(sn, IIf(enVersion, "E", "S"), "", misc, xmlCt)
             ElseIf sn <> "" Then
                 TryIt = CheckData4Trial(sn, "1", misc)

@@ -12,7 +12,7 @@ Public Class FormRegistration
 
     Private Sub btnRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegister.Click
         Dim PWS_Id As String
-        ' A valid code is five groups of six uppercase letters or digits joined by hyphens, 35
+        ' A valid code is five groups of six uppercase letters or digits joined by hyphens, 34
         ' characters in all, so lowercase input fails.
         Dim RCPattern As New Regex("^([\dA-Z]{6}-){4}[\dA-Z]{6}$")
         ' Trim drops surrounding spaces only, so inner spaces still fail the pattern.
