@@ -6,9 +6,7 @@ Public Class FormMainTests
     <Fact>
     Public Sub StartWritesTheDefaultSettingsAndOpensTheTrialDialog()
         OnOwnThread(Sub()
-                        Dim opened As Boolean = False
-                        Start(Sub(dlg) opened = True)
-                        Assert.True(opened)
+                        Start(Sub(dlg) Assert.Equal("", dlg.txtTC.Text))
                         Dim apps As XElement = XElement.Load(SettingsPath).Element("Apps")
                         Dim wheel As XElement = apps.Elements("App").Single().Elements("Wheel").Single()
                         Assert.Equal(PwsStrings.appName, apps.Element("App").Attribute("Name").Value)
@@ -21,7 +19,7 @@ Public Class FormMainTests
     Public Sub StartChecksAStoredCodeAndOpensTheDialogWhenTheServerRefusesIt()
         OnOwnThread(Sub()
                         Dim rc As String = "ABCDEF-123456-ABCDEF-123456-ABCDEF", tc As String = "ABCDE-12345-ABCDE-12345-ABCDE"
-                        Start(Sub(dlg) dlg.Text = dlg.Text).UpdateSettingsXmlFileSerialNum(rc)
+                        Start().UpdateSettingsXmlFileSerialNum(rc)
                         Using boxes As New Boxes
                             Start(Sub(dlg) Assert.Equal("", dlg.txtTC.Text), keepSettings:=True)
                             Assert.StartsWith("CheckSn4Purch Requester=PlanetWheelShortcuts Sn=" & rc & " SnType=E", Requests().Last())
@@ -41,7 +39,7 @@ Public Class FormMainTests
     <Fact>
     Public Sub RegistrationFromTheAboutBoxRejectsAMalformedCodeAndStoresNoRefusedOne()
         OnOwnThread(Sub()
-                        Dim fm As FormMain = Start(Sub(dlg) dlg.Text = dlg.Text)
+                        Dim fm As FormMain = Start()
                         Dim rc As String = "ABCDEF-123456-ABCDEF-123456-ABCDEF"
                         Using boxes As New Boxes
                             WhenOpen(Of FormAbout)(Sub(about)
@@ -68,7 +66,7 @@ Public Class FormMainTests
     <Fact>
     Public Sub PwsIdMatchesOnlyTheStoredTrialCodeUntilUpdatePwsIdEmptiesIt()
         OnOwnThread(Sub()
-                        Dim fm As FormMain = Start(Sub(dlg) dlg.Text = dlg.Text)
+                        Dim fm As FormMain = Start()
                         Dim tc As String = "ABCDE-12345-ABCDE-12345-ABCDE"
                         Assert.False(fm.CheckPwsId4Tc(tc))
                         fm.UpdateSettingsXmlFilePwsId(fm.CalcPwsId4mTc(tc))

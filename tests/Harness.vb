@@ -58,7 +58,7 @@ Friend Module Harness
     ''' keepSettings. The registration/trial dialog that the load opens is handed to drive, then
     ''' closed as a trial if drive left it open.
     ''' </summary>
-    Friend Function Start(ByVal drive As Action(Of FormRegistrationTrial), Optional ByVal enVersion As Boolean = True,
+    Friend Function Start(Optional ByVal drive As Action(Of FormRegistrationTrial) = Nothing, Optional ByVal enVersion As Boolean = True,
                           Optional ByVal keepSettings As Boolean = False) As FormMain
         Dim unused As Integer = server.Value
         If Not keepSettings Then File.Delete(SettingsPath)
@@ -66,7 +66,7 @@ Friend Module Harness
         Dim fm As FormMain = Global.PlanetWheelShortcuts.My.MyProject.Forms.FormMain
         fm.enVersion = enVersion
         WhenOpen(Of FormRegistrationTrial)(Sub(dlg)
-                                                drive(dlg)
+                                                If drive IsNot Nothing Then drive(dlg)
                                                 If dlg.Visible Then
                                                     fm.TryIt = True
                                                     dlg.Close()
@@ -76,15 +76,16 @@ Friend Module Harness
     End Function
 
     ''' <summary>
-    ''' Runs open, which opens a modal form of type T, and hands that form to drive once it shows.
+    ''' Runs open, which must open a modal form of type T, and hands that form to drive once it shows.
     ''' </summary>
     Friend Sub WhenOpen(Of T As Form)(ByVal drive As Action(Of T), ByVal open As Action)
-        Dim failure As ExceptionDispatchInfo = Nothing
+        Dim failure As ExceptionDispatchInfo = Nothing, shown As Boolean = False
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    Dim frm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
                                    If frm Is Nothing Then Return
                                    timer.Stop()
+                                   shown = True
                                    Try
                                        drive(frm)
                                    Catch ex As Exception
@@ -97,6 +98,7 @@ Friend Module Harness
         open()
         timer.Dispose()
         If failure IsNot Nothing Then failure.Throw()
+        Assert.True(shown, GetType(T).Name & " did not open.")
     End Sub
 
     ''' <summary>
