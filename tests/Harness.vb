@@ -66,11 +66,14 @@ Friend Module Harness
         Dim fm As FormMain = Global.PlanetWheelShortcuts.My.MyProject.Forms.FormMain
         fm.enVersion = enVersion
         WhenOpen(Of FormRegistrationTrial)(Sub(dlg)
-                                                If drive IsNot Nothing Then drive(dlg)
-                                                If dlg.Visible Then
-                                                    fm.TryIt = True
-                                                    dlg.Close()
-                                                End If
+                                                Try
+                                                    If drive IsNot Nothing Then drive(dlg)
+                                                Finally
+                                                    If dlg.Visible Then
+                                                        fm.TryIt = True
+                                                        dlg.Close()
+                                                    End If
+                                                End Try
                                             End Sub, AddressOf fm.Show)
         Return fm
     End Function
@@ -90,8 +93,7 @@ Friend Module Harness
                                        drive(frm)
                                    Catch ex As Exception
                                        failure = ExceptionDispatchInfo.Capture(ex)
-                                       If TypeOf frm Is FormRegistrationTrial Then Global.PlanetWheelShortcuts.My.MyProject.Forms.FormMain.TryIt = True
-                                       frm.Close()
+                                       If frm.Visible Then frm.Close()
                                    End Try
                                End Sub
         timer.Start()
