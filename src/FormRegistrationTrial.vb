@@ -20,7 +20,7 @@ Public Class FormRegistrationTrial
 
     Private Sub GetRCviaQuateVia()
 
-        Dim email = Trim(cboEmailRC.Text), msg As String, coupon As String
+        Dim email = Trim(cboEmailRC.Text)
 
         If Not CheckEmailFormat(email) Then
             MessageBox.Show(My.Resources.PwsStrings.msgInvalidEmailFormat & vbCrLf _
@@ -654,7 +654,7 @@ Public Class FormRegistrationTrial
 
     Private Sub btnGetTC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGetTC.Click
 
-        Dim email = Trim(cboEmailTC.Text), msg As String, coupon As String
+        Dim email = Trim(cboEmailTC.Text)
 
         If Not CheckEmailFormat(email) Then
             MessageBox.Show(My.Resources.PwsStrings.msgInvalidEmailFormat, _

@@ -215,8 +215,6 @@ Public Class Settings
     ''' type.
     ''' </summary>
     Friend Sub InitSetupVars4Wheel(ByRef wheelSetup As PlanetWheelSetup)
-        Dim seStringsList As New List(Of Object)
-
         With wheelSetup
             .planetCount = 1
             .planetSize = 33
