@@ -1,7 +1,5 @@
 Imports System.Drawing
 Imports System.Xml.Linq
-Imports Microsoft
-Imports Microsoft.VisualBasic.CompilerServices
 Imports PlanetWheelShortcuts.ModTypeDef
 Imports PlanetWheelShortcuts.My.Resources
 Imports System.IO
