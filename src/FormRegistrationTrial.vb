@@ -39,7 +39,7 @@ Public Class FormRegistrationTrial
                            My.Resources.PwsStrings.msgConfirm, MessageBoxButtons.YesNo, _
                            MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
 
-            Dim snType As String = "S", period As String, affiID As String, tmpStr As String
+            Dim snType As String = "S", period As String, affiID As String
 
             If rdoOneYear.Checked Then
                 period = "365"
@@ -51,8 +51,7 @@ Public Class FormRegistrationTrial
                 period = "20000"
                 affiID = ""
             End If
-            tmpStr = "注册码和付款码发送中... 大概需要5秒钟，请耐心等待！"
-            PrepareFetchingCode(tmpStr)
+            PrepareFetchingCode("注册码和付款码发送中... 大概需要5秒钟，请耐心等待！")
             GenerateRCandSend(email, snType, affiID, period)
             FinishFetchingCode()
         End If
@@ -61,9 +60,8 @@ Public Class FormRegistrationTrial
 
     Private Function CheckCouponFormat(ByVal coupon As String) As Boolean
 
-        Dim s As String = coupon
         Dim r As Regex = New Regex("^[\dA-Z]{6}$")
-        If r.IsMatch(s) Then
+        If r.IsMatch(coupon) Then
             Return True
         End If
 
@@ -73,9 +71,8 @@ Public Class FormRegistrationTrial
 
     Private Function CheckEmailFormat(ByVal email As String) As Boolean
 
-        Dim s As String = email
         Dim r As Regex = New Regex("^[\w\.\-]+@[\w\-]+(\.\w{2,4})+$")
-        If r.IsMatch(s) Then
+        If r.IsMatch(email) Then
             Return True
         End If
 
